@@ -14,7 +14,8 @@ port = sys.argv[1] if len(sys.argv) > 1 else "/dev/ttyUSB0"
 master, slave = os.openpty()
 tty.setraw(slave)
 os.symlink(os.ttyname(slave), port)
-signal.signal(signal.SIGTERM, lambda *_: sys.exit(0))
+for stop in (signal.SIGINT, signal.SIGTERM):
+    signal.signal(stop, lambda *_: sys.exit(0))
 print("matrix at", port, flush=True)
 columns = []
 try:
@@ -28,7 +29,5 @@ try:
                 print("".join("#" if column >> bit & 1 else "." for column in columns))
             sys.stdout.flush()
             columns = []
-except KeyboardInterrupt:
-    pass
 finally:
     os.unlink(port)

@@ -95,8 +95,12 @@ Public Class Editor
     End Function
 
     Public Shared Function WarteAufFenster(name As String) As String
-        WarteBis(Function() Fenster(name) <> "", "a window named " & name)
-        Return Fenster(name)
+        Dim gefunden As String = ""
+        WarteBis(Function()
+                     gefunden = Fenster(name)
+                     Return gefunden <> ""
+                 End Function, "a window named " & name)
+        Return gefunden
     End Function
 
     Public Shared Sub WarteBis(bedingung As Func(Of Boolean), was As String)
