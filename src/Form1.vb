@@ -69,7 +69,7 @@ Public Class Form1
         Dim AnzeigeTabellenZeile As Integer = 40
         Dim ledbyte As Byte
 
-        graphicObj = Me.CreateGraphics
+        graphicObj = e.Graphics
 
         For i As Integer = 0 To zeichen.Length - 1
             ' Rows wrap only at a character boundary. A character takes 5 columns plus a 2-column
@@ -135,9 +135,10 @@ Public Class Form1
                 Me.ToolStripButton3.Enabled = True
                 ' The last byte of the file is not counted as a column. The save handler writes
                 ' one byte past the last column, so a saved file loads back with the same ledpos.
-                ledpos = ledtext.Length - 1
+                ledpos = Math.Min(Math.Max(ledtext.Length - 1, 0), 128)
                 ' Restores the 129-byte buffer so later edits can append.
                 ReDim Preserve ledtext(128)
+                Me.Invalidate()
             Catch ex As Exception
                 Me.Cursor = Cursors.Default
                 MsgBox("Fehler beim Einlesen der Datei" & vbCr & openFileDialog1.FileName & vbCr & vbCr & ex.ToString, MsgBoxStyle.Critical, "Fehler")
@@ -150,11 +151,11 @@ Public Class Form1
     Private Sub ToolStripButton3_Click(sender As Object, e As EventArgs) Handles ToolStripButton3.Click
         Dim i As Integer
         Me.Cursor = Cursors.WaitCursor
-        Me.SerialPort1.PortName = Me.ToolStripComboBox1.SelectedItem
         Me.SerialPort1.NewLine = vbCr
         Me.SerialPort1.ReadTimeout = 1000
         Me.SerialPort1.WriteTimeout = 1000
         Try
+            Me.SerialPort1.PortName = Me.ToolStripComboBox1.SelectedItem
             Me.SerialPort1.BaudRate = 2400
             Me.SerialPort1.Open()
         Catch ex As System.IO.IOException
@@ -163,9 +164,11 @@ Public Class Form1
             Exit Sub
         Catch ex As Exception
             MsgBox("Fehler beim öffnen des Ports", MsgBoxStyle.Critical, "Error")
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End Try
 
-        Me.ToolStripProgressBar1.Maximum = ledtext.Length
+        Me.ToolStripProgressBar1.Maximum = ledpos
         Me.ToolStripProgressBar1.Step = 1
 
         Try
@@ -179,6 +182,7 @@ Public Class Form1
             Me.SerialPort1.Write(New Byte() {255}, 0, 1)
             Me.SerialPort1.Close()
         Catch ex As Exception
+            Me.SerialPort1.Close()
             MsgBox("Fehler beim Senden", MsgBoxStyle.Critical, "Error")
         End Try
 
@@ -206,7 +210,7 @@ Public Class Form1
         If Me.ledpos < 123 Then
             ' A character cell is 21 pixels wide (7 columns × 3 pixels).
             mausx = (MousePos.X - 6) \ 21
-            mausy = (MousePos.Y - 35) \ 30
+            mausy = (MousePos.Y - 35) \ 29
             ' Index of the clicked character's first byte, with 39 characters per row and 5 bytes
             ' each. Example: row 1, cell 2 gives 2·5 + 1·195 = 205.
             anwohl = mausx * 5 + mausy * 39 * 5

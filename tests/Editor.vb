@@ -73,6 +73,13 @@ Public Class Editor
         Return File.ReadAllBytes(datei)
     End Function
 
+    ''' <summary>Opens a file through the open dialog and waits for the title to name it.</summary>
+    Public Sub Open(datei As String)
+        Click(Oeffnen)
+        TypeInDialog("Open", datei)
+        WarteBis(Function() Title = Titel & " [" & Path.GetFileName(datei) & "]", "the title to name " & datei)
+    End Sub
+
     Public Sub TypeInDialog(titel As String, datei As String)
         WarteAufFenster("^" & titel & "$")
         Run("xdotool", "type --delay 30 """ & datei & """")

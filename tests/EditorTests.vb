@@ -82,12 +82,20 @@ Public Class EditorTests
         File.WriteAllBytes(Datei("vorlage.8x8"), vorlage)
         Using editor As New Editor()
             Editor.WarteBis(Function() editor.Pixel(Editor.Senden).ToArgb() <> Color.White.ToArgb(), "the send button to be disabled")
-            editor.Click(Editor.Oeffnen)
-            editor.TypeInDialog("Open", Datei("vorlage.8x8"))
-            Editor.WarteBis(Function() editor.Title = Editor.Titel & " [vorlage.8x8]", "the title to name the file")
+            editor.Open(Datei("vorlage.8x8"))
             Editor.WarteBis(Function() editor.Pixel(Editor.Senden).ToArgb() = Color.White.ToArgb(), "the send button to be enabled")
             editor.ClickButton("Leerspalte")
             Assert.Equal(Spalten("H"c).Concat({0, 0, 0}), editor.Save(Datei("zurueck.8x8")))
+
+            ' A longer file fills the strip up to its 128 columns; an empty one leaves it empty.
+            Dim lang As Byte() = Enumerable.Range(1, 200).Select(Function(b) CByte(b)).ToArray()
+            File.WriteAllBytes(Datei("lang.8x8"), lang)
+            editor.Open(Datei("lang.8x8"))
+            Assert.Equal(lang.Take(129), editor.Save(Datei("lang-zurueck.8x8")))
+            File.WriteAllBytes(Datei("leer.8x8"), {})
+            editor.Open(Datei("leer.8x8"))
+            editor.ClickButton("Leerspalte")
+            Assert.Equal(New Byte() {0, 0}, editor.Save(Datei("leer-zurueck.8x8")))
         End Using
     End Sub
 
