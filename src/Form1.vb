@@ -204,7 +204,7 @@ Public Class Form1
         Dim mausx As Integer
         Dim mausy As Integer
         Dim mausoffsetx As Integer
-        Dim anwohl As Integer
+        Dim auswahl As Integer
 
         ' A character needs 5 free slots. At ledpos 122 it fills indices 122 to 126.
         If Me.ledpos < 123 Then
@@ -213,12 +213,12 @@ Public Class Form1
             mausy = (MousePos.Y - 35) \ 29
             ' Index of the clicked character's first byte, with 39 characters per row and 5 bytes
             ' each. Example: row 1, cell 2 gives 2·5 + 1·195 = 205.
-            anwohl = mausx * 5 + mausy * 39 * 5
+            auswahl = mausx * 5 + mausy * 39 * 5
             ' All five bytes of the character must exist in the font table.
-            If anwohl >= 0 AndAlso anwohl + 4 < Me.zeichen.Length Then
+            If auswahl >= 0 AndAlso auswahl + 4 < Me.zeichen.Length Then
                 For i As Integer = 0 To 4
                     mausoffsetx = i
-                    feldnr = anwohl + mausoffsetx
+                    feldnr = auswahl + mausoffsetx
                     Me.ledtext(ledpos) = Me.zeichen(feldnr)
                     Me.ledpos += 1
                 Next
