@@ -203,7 +203,6 @@ Public Class Form1
         Dim feldnr As Integer
         Dim mausx As Integer
         Dim mausy As Integer
-        Dim mausoffsetx As Integer
         Dim auswahl As Integer
 
         ' A character needs 5 free slots. At ledpos 122 it fills indices 122 to 126.
@@ -217,8 +216,7 @@ Public Class Form1
             ' All five bytes of the character must exist in the font table.
             If auswahl >= 0 AndAlso auswahl + 4 < Me.zeichen.Length Then
                 For i As Integer = 0 To 4
-                    mausoffsetx = i
-                    feldnr = auswahl + mausoffsetx
+                    feldnr = auswahl + i
                     Me.ledtext(ledpos) = Me.zeichen(feldnr)
                     Me.ledpos += 1
                 Next
