@@ -62,7 +62,6 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
-        Dim ledBrush As New SolidBrush(Color.Red)
         Dim graphicObj As Graphics
 
         Dim AnzeigeTabellenSpalte As Integer = 0
@@ -115,8 +114,6 @@ Public Class Form1
             AnzeigeTabellenSpalte += 1
         Next
         If ledpos > 0 Then Me.ToolStripButton3.Enabled = True
-
-        ledBrush.Dispose()
 
     End Sub
 
