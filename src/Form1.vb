@@ -21,7 +21,7 @@ Public Class Form1
         Dim myAsmName As System.Reflection.AssemblyName
         myAsmName = System.Reflection.Assembly.GetExecutingAssembly.GetName()
         Dim myVersion As Version = myAsmName.Version
-        fenstertitel = myAsmName.Name.ToString & " - " & myVersion.Major.ToString & "." & myVersion.Minor.ToString
+        fenstertitel = myAsmName.Name & " - " & myVersion.Major.ToString & "." & myVersion.Minor.ToString
         Me.Text = fenstertitel
 
         Try
